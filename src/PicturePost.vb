@@ -9,7 +9,6 @@ Imports System.Net
 
 Public Class PicturePost
 
-    Private WithEvents _flickr As Flickr
     ''' <summary>
     ''' Stays empty until OK builds the HTML.
     ''' </summary>
@@ -337,6 +336,9 @@ Public Class PicturePost
         Dim tmpFlickrID As String
         Dim tmpPhotoInfo As FlickrNet.PhotoInfo
         Dim objWP As System.Net.WebProxy
+        ' A local, not a field: a field of a FlickrNet type makes Mono load FlickrNet with this
+        ' class, before New has added the resolve handler.
+        Dim _flickr As Flickr
 
         'Display upload dialog box - 'Show the add picture dialog box 
         ' If Cancel is chosen, nothing is added.
