@@ -49,7 +49,8 @@ Public Class UploadPicture
     Private Sub UploadPicture_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' A setting is restored only when its height is zero or more; otherwise the designer
         ' position and size stay.
-        If My.Settings.UploadPictureLocation.Height > -1 Then Me.Location = My.Settings.UploadPictureLocation
+        ' Manual, or Mono centres the dialog on its parent again once Load is over.
+        If My.Settings.UploadPictureLocation.Height > -1 Then Me.StartPosition = FormStartPosition.Manual : Me.Location = My.Settings.UploadPictureLocation
         If My.Settings.UploadPictureDialogSize.Height > -1 Then Me.Size = My.Settings.UploadPictureDialogSize
 
         If IO.Directory.Exists(_Settings.LastFolderUsed) Then
