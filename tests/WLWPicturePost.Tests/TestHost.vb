@@ -90,8 +90,7 @@ Friend Class User
     ''' When a form of type T is on top, does what the user does there.
     ''' </summary>
     Public Function [On](Of T As Form)(ByVal action As Action(Of T)) As User
-        _steps.Enqueue(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))(Function(f) TypeOf f Is T, Sub(f) action(CType(f, T))))
-        Return Me
+        Return Add(Function(f) TypeOf f Is T, Sub(f) action(CType(f, T)))
     End Function
 
     ''' <summary>
@@ -99,8 +98,7 @@ Friend Class User
     ''' Before that, sees the folder it opened in.
     ''' </summary>
     Public Function PickFile(ByVal file As String, Optional ByVal seeFolder As Action(Of String) = Nothing) As User
-        _steps.Enqueue(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))( _
-            Function(f) f.GetType.Name = "DialogForm", _
+        Return Add(Function(f) f.GetType.Name = "DialogForm", _
             Sub(f)
                 If seeFolder IsNot Nothing Then seeFolder(Find(Of Control)(f, Function(c) c.GetType.Name = "DirComboBox").Text)
                 If file Is Nothing Then
@@ -109,20 +107,22 @@ Friend Class User
                     Find(Of ComboBox)(f, Function(c) c.Focused).Text = file
                     Click(f, "Open")
                 End If
-            End Sub))
-        Return Me
+            End Sub)
     End Function
 
     ''' <summary>
     ''' Reads the message box that comes up into messages, and presses OK.
     ''' </summary>
     Public Function ReadMessage(ByVal messages As List(Of String)) As User
-        _steps.Enqueue(Tuple.Create(Of Func(Of Form, Boolean), Action(Of Form))( _
-            Function(f) f.GetType.Name = "MessageBoxForm", _
+        Return Add(Function(f) f.GetType.Name = "MessageBoxForm", _
             Sub(f)
                 messages.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 Click(f, "OK")
-            End Sub))
+            End Sub)
+    End Function
+
+    Private Function Add(ByVal match As Func(Of Form, Boolean), ByVal action As Action(Of Form)) As User
+        _steps.Enqueue(Tuple.Create(match, action))
         Return Me
     End Function
 
