@@ -52,11 +52,9 @@ Namespace FlickrNet
     ''' </summary>
     Public Class FlickrException
         Inherits Exception
-        Public ReadOnly Code As Integer
 
-        Public Sub New(ByVal code As Integer, ByVal message As String)
+        Public Sub New(ByVal message As String)
             MyBase.New(message)
-            Me.Code = code
         End Sub
     End Class
 
@@ -213,8 +211,7 @@ Namespace FlickrNet
                 rsp = XElement.Load(response.GetResponseStream())
             End Using
             If rsp.Attribute("stat").Value <> "ok" Then
-                Dim err As XElement = rsp.Element("err")
-                Throw New FlickrException(CInt(err.Attribute("code").Value), err.Attribute("msg").Value)
+                Throw New FlickrException(rsp.Element("err").Attribute("msg").Value)
             End If
             Return rsp
         End Function

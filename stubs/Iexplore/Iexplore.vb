@@ -1,6 +1,7 @@
 ' Stand-in for the web browser that the plug-in starts as "Iexplore.exe" to sign in: it visits
 ' the address it is given (an HTTP GET), prints it, and exits, as a user who approves the page
-' and closes the browser would. Its folder goes on PATH.
+' and closes the browser would. Mono runs it by its bare name from the working folder, so it
+' is kept there.
 Imports System.Net
 
 Module Iexplore

@@ -97,19 +97,18 @@ Module PhotoService
                 Dim token As String = NewSecret()
                 store.Tokens.Add(token, store.Frobs(frob))
                 store.Frobs.Remove(frob)
-                Return AuthAnswer(token, store.Tokens(token))
+                Return AuthAnswer(token)
             Case "flickr.auth.checkToken"
                 Dim token As String = If(query("auth_token"), "")
                 If Not store.Tokens.ContainsKey(token) Then Return Fail(98, "Invalid auth token")
-                Return AuthAnswer(token, store.Tokens(token))
+                Return AuthAnswer(token)
             Case "flickr.photos.getInfo"
                 Dim photo As Photo = Nothing
                 If Not store.Photos.TryGetValue(If(query("photo_id"), ""), photo) Then Return Fail(1, "Photo not found")
                 Return Ok(New XElement("photo", New XAttribute("id", photo.Id), New XAttribute("secret", photo.Secret), _
                                        New XElement("owner", New XAttribute("username", photo.Owner)), _
                                        New XElement("title", photo.Title), _
-                                       New XElement("description", photo.Description), _
-                                       New XElement("urls", New XElement("url", New XAttribute("type", "photopage"), PageUrl(service, photo)))))
+                                       New XElement("urls", New XElement("url", PageUrl(service, photo)))))
             Case Else
                 Return Fail(112, "Method not found")
         End Select
@@ -177,9 +176,8 @@ Module PhotoService
         End Using
     End Function
 
-    Private Function AuthAnswer(ByVal token As String, ByVal user As String) As XElement
-        Return Ok(New XElement("auth", New XElement("token", token), New XElement("perms", "write"), _
-                               New XElement("user", New XAttribute("username", user))))
+    Private Function AuthAnswer(ByVal token As String) As XElement
+        Return Ok(New XElement("auth", New XElement("token", token)))
     End Function
 
     Private Function NewSecret() As String

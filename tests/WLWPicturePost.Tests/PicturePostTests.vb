@@ -58,7 +58,7 @@ Public Class PicturePostTests
     <Fact>
     Public Sub AddPicture_ListsFittedThumbnails_AndOnlyTheTickedAreInserted()
         Dim post As New PicturePost
-        Dim wide, tall As Bitmap
+        Dim wide As Bitmap = Nothing, tall As Bitmap = Nothing
         Dim kept As PhotoInfo = Nothing
         Using user As New User
             user.PickFile(MakePicture(400, 200)).On(Upload) _
