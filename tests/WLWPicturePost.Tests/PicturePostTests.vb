@@ -14,6 +14,11 @@ Public Class PicturePostTests
 
     Private Shared ReadOnly Upload As Action(Of UploadPicture) = Sub(f) f.UploadButton.PerformClick()
 
+    Private Shared Sub Send(ByVal dialog As UploadPicture, ByVal service As Integer)
+        dialog.ServiceComboBox.SelectedIndex = service ' 0 Flickr, 1 23HQ
+        dialog.UploadButton.PerformClick()
+    End Sub
+
     Private Shared Function Listed(ByVal post As PicturePost, ByVal index As Integer) As PhotoInfo
         Return CType(post.UploadedListView.Items(index).Tag, UploadedPicture).UploadedPhotoInfo
     End Function
@@ -61,12 +66,13 @@ Public Class PicturePostTests
         Dim wide As Bitmap = Nothing, tall As Bitmap = Nothing
         Dim kept As PhotoInfo = Nothing
         Using user As New User
-            user.PickFile(MakePicture(400, 200)).On(Upload) _
+            ' One picture to each service: each item shows its own thumbnail.
+            user.PickFile(MakePicture(400, 200)).On(Of UploadPicture)(Sub(f) Send(f, 1)) _
                 .On(Of PicturePost)(Sub(f) f.AddPictureButton.PerformClick()) _
-                .PickFile(MakePicture(200, 400)).On(Upload) _
+                .PickFile(MakePicture(200, 400)).On(Of UploadPicture)(Sub(f) Send(f, 0)) _
                 .On(Of PicturePost)(Sub(f)
-                                        wide = CType(f.UploadedImageList.Images(0), Bitmap)
-                                        tall = CType(f.UploadedImageList.Images(1), Bitmap)
+                                        wide = CType(f.UploadedImageList.Images(f.UploadedListView.Items(0).ImageKey), Bitmap)
+                                        tall = CType(f.UploadedImageList.Images(f.UploadedListView.Items(1).ImageKey), Bitmap)
                                         kept = Listed(f, 1)
                                         f.UploadedListView.Items(0).Checked = False
                                         f.InsertAsComboBox.SelectedIndex = 2
