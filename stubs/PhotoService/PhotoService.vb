@@ -29,7 +29,7 @@ Module PhotoService
     End Class
 
     Private ReadOnly Stores As New Dictionary(Of String, Store) From {{"flickr", New Store}, {"23hq", New Store}}
-    ' The last photo id given out by either service, started from the clock so that ids don't repeat after a restart.
+    ''' <summary>The last photo id given out by either service, started from the clock so that ids don't repeat after a restart.</summary>
     Private LastPhotoId As Long = DateTimeOffset.UtcNow.ToUnixTimeMilliseconds
     Private UserName As String
     Private Root As String
@@ -121,7 +121,8 @@ Module PhotoService
         If Not store.Tokens.TryGetValue(If(query("auth_token"), ""), owner) Then Return Fail(98, "Invalid auth token")
         Dim body As New MemoryStream
         request.InputStream.CopyTo(body)
-        Dim photo As New Photo With {.Id = Threading.Interlocked.Increment(LastPhotoId).ToString, .Secret = NewSecret().Substring(0, 10), .Owner = owner, _
+        LastPhotoId += 1
+        Dim photo As New Photo With {.Id = LastPhotoId.ToString, .Secret = NewSecret().Substring(0, 10), .Owner = owner, _
                                      .Title = query("title"), .Description = query("description"), .Tags = query("tags"), .Bytes = body.ToArray}
         store.Photos.Add(photo.Id, photo)
         Console.WriteLine("Stored photo " & photo.Id & " (" & photo.Bytes.Length & " bytes) for " & owner)
