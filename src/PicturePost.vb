@@ -204,10 +204,10 @@ Public Class PicturePost
         For Each RefAssembly As System.Reflection.AssemblyName In ReferencedAssemblies
             ' Assemblies are matched by simple name only, the text before the first comma, so any
             ' version, culture or key of a referenced assembly is accepted.
-            If RefAssembly.FullName.Substring(0, RefAssembly.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+            If RefAssembly.FullName.Substring(0, RefAssembly.FullName.IndexOf(",")) = args.Name.Split(","c)(0) Then
                 ' The file is looked for as "<PrivateBinPath>\WLWPicturePost\<simple name>.dll".
                 ' Only assemblies this plugin itself references get here.
-                Dim DLLPath As String = System.AppDomain.CurrentDomain.SetupInformation.PrivateBinPath & "\WLWPicturePost\" & args.Name.Substring(0, args.Name.IndexOf(",")) & ".dll"
+                Dim DLLPath As String = System.AppDomain.CurrentDomain.SetupInformation.PrivateBinPath & "\WLWPicturePost\" & args.Name.Split(","c)(0) & ".dll"
                 Dim tmpAssembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
                 Return tmpAssembly
             End If
@@ -249,6 +249,9 @@ Public Class PicturePost
             ' 100x100 matches UploadedImageList.ImageSize, so the thumbnail is not stretched
             ' again.
             Dim tmpImage As System.Drawing.Image = ScaleBitmap(OriginalImage, 100, 100)
+            OriginalImage.Dispose()
+            ms.Dispose()
+            objWC.Dispose()
 
             'Add the images to the images lists
             UploadedImageList.Images.Add(UploadedPictureInfo.UploadedPhotoInfo.PhotoId, tmpImage)
@@ -343,6 +346,7 @@ Public Class PicturePost
         'Display upload dialog box - 'Show the add picture dialog box 
         ' If Cancel is chosen, nothing is added.
         If UploadMyPicture.ShowDialog(Me, _Settings) = System.Windows.Forms.DialogResult.Cancel Then
+            UploadMyPicture.Dispose()
             ' Any result other than Cancel goes on to read the uploaded picture.
             Exit Sub
         End If

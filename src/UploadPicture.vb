@@ -112,8 +112,9 @@ Public Class UploadPicture
     Private Sub UploadBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles UploadBackgroundWorker.DoWork
         SetStatus("Uploading picture")
 
-        'Do the actual upload
-        UploadPictureToService(Me.FilePicker1.Filepath, TitleTextBox.Text, DescriptionTextBox.Text, TagsTextBox.Text)
+        'Do the actual upload, with the path and details that UploadButton_Click read on the UI thread
+        Dim Details() As String = CType(e.Argument, String())
+        UploadPictureToService(Details(0), Details(1), Details(2), Details(3))
     End Sub
 
     ''' <summary>
@@ -124,6 +125,11 @@ Public Class UploadPicture
         EnableControls(True)
         SetStatus("")
         _UploadingPicture = False
+
+        ' A failed upload, or one the worker gave up on, leaves the dialog open, so the user can try
+        ' again or cancel.
+        If e.Error IsNot Nothing Then MsgBox("There was a problem uploading the photo: " & e.Error.Message, , "Problem Uploading")
+        If e.Error IsNot Nothing OrElse _UploadedPhotoID Is Nothing Then Exit Sub
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
@@ -147,7 +153,7 @@ Public Class UploadPicture
             EnableControls(False)
             ' Called again so _Settings reflects the combo box at the moment the upload starts.
             SetCurrentPhotoService()
-            UploadBackgroundWorker.RunWorkerAsync()
+            UploadBackgroundWorker.RunWorkerAsync(New String() {Me.FilePicker1.Filepath, TitleTextBox.Text, DescriptionTextBox.Text, TagsTextBox.Text})
         End If
     End Sub
 
@@ -186,6 +192,7 @@ Public Class UploadPicture
         Dim MyProcess As Process = Process.Start("Iexplore.exe", AuthUrl)
         SetStatus("Waiting for Internet Explorer to be closed")
         MyProcess.WaitForExit()
+        MyProcess.Dispose()
         SetStatus("Getting and saving authentication token")
 
         Dim MyAuth As Auth = MyFlickr.AuthGetToken(myFrob)
@@ -282,6 +289,7 @@ Public Class UploadPicture
         If Not _flickr.IsAuthenticated Then
             'Get the authentication token (will redirect to browser
             AuthToken = GetServiceAuthToken()
+            _flickr.AuthToken = AuthToken
         End If
 
         Dim Cancelled As Boolean = False
@@ -298,8 +306,8 @@ Public Class UploadPicture
         Me.Cancel_Button.Enabled = enable
         Me.UploadButton.Enabled = enable
         Me.UploadingLabel.Visible = Not enable
-        ' Disabling the panel locks every input field and the service choice while the worker
-        ' reads them.
+        ' Disabling the panel locks every input field and the service choice while the upload
+        ' runs.
         Me.TableLayoutPanel2.Enabled = enable
     End Sub
 

@@ -61,10 +61,10 @@ Namespace FlickrNet
     Public Class Flickr
         Private _apiKey As String
         Private _sharedSecret As String
-        Private _authToken As String
 
         Public CurrentService As SupportedService = SupportedService.Flickr
         Public Proxy As IWebProxy
+        Public AuthToken As String
 
         Public Event OnUploadProgress As EventHandler(Of UploadProgressEventArgs)
 
@@ -75,7 +75,7 @@ Namespace FlickrNet
         Public Sub New(ByVal apiKey As String, ByVal sharedSecret As String, ByVal authToken As String)
             _apiKey = apiKey
             _sharedSecret = sharedSecret
-            _authToken = authToken
+            Me.AuthToken = authToken
         End Sub
 
         ''' <summary>
@@ -83,7 +83,7 @@ Namespace FlickrNet
         ''' </summary>
         Public ReadOnly Property IsAuthenticated() As Boolean
             Get
-                Return Not String.IsNullOrEmpty(_authToken)
+                Return Not String.IsNullOrEmpty(AuthToken)
             End Get
         End Property
 
@@ -112,7 +112,7 @@ Namespace FlickrNet
         ''' </summary>
         Public Function UploadPicture(ByVal fileName As String, ByVal title As String, ByVal description As String, ByVal tags As String, _
                                       ByVal isPublic As Boolean, ByVal isFamily As Boolean, ByVal isFriend As Boolean) As String
-            Dim query As String = Sign("auth_token", _authToken, "title", title, "description", description, "tags", tags, _
+            Dim query As String = Sign("auth_token", AuthToken, "title", title, "description", description, "tags", tags, _
                                        "is_public", Flag(isPublic), "is_family", Flag(isFamily), "is_friend", Flag(isFriend))
             Dim request As HttpWebRequest = NewRequest(ServiceUrl() & "services/upload/?" & query)
             request.Method = "POST"
@@ -137,7 +137,7 @@ Namespace FlickrNet
         End Function
 
         Public Function PhotosGetInfo(ByVal photoId As String) As PhotoInfo
-            Dim photo As XElement = CallMethod("flickr.photos.getInfo", "photo_id", photoId, "auth_token", _authToken).Element("photo")
+            Dim photo As XElement = CallMethod("flickr.photos.getInfo", "photo_id", photoId, "auth_token", AuthToken).Element("photo")
             ' Images are kept at photos/<id>_<secret><size>.jpg, the sizes as Flickr names them.
             Dim image As String = ServiceUrl() & "photos/" & photoId & "_" & photo.Attribute("secret").Value
             Dim info As New PhotoInfo

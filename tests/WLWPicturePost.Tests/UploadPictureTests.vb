@@ -98,6 +98,27 @@ Public Class UploadPictureTests
     End Sub
 
     <Fact>
+    Public Sub FailedUpload_SaysWhy_AndTheDialogStaysOpenToTryAgain()
+        Dim messages As New List(Of String)
+        Dim dialog As New UploadPicture
+        Dim upload As Func(Of String, Action(Of UploadPicture)) = Function(service) Sub(f)
+                                                                                   Environment.SetEnvironmentVariable("PHOTOSERVICE_URL", service)
+                                                                                   f.UploadButton.PerformClick()
+                                                                               End Sub
+        Try
+            Using user As New User
+                ' Nothing answers on port 8125: the photo service can't be reached.
+                user.PickFile(MakePicture(10, 10)).On(upload("http://localhost:8125/")).ReadMessage(messages).On(upload(ServiceUrl))
+                Assert.Equal(DialogResult.OK, dialog.ShowDialog(Nothing, New Settings(New HostProperties)))
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("PHOTOSERVICE_URL", ServiceUrl)
+        End Try
+        Assert.StartsWith("There was a problem uploading the photo: ", Assert.Single(messages))
+        Assert.NotNull(dialog.UploadedPicture.UploadedPhotoID)
+    End Sub
+
+    <Fact>
     Public Sub TwentyThreeHQ_IsRemembered_AndItsPicturesLinkToTheirPage()
         Dim host As New HostProperties
         Dim picture As String = MakePicture(10, 10)
