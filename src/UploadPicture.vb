@@ -129,7 +129,7 @@ Public Class UploadPicture
         ' A failed upload, or one the worker gave up on, leaves the dialog open, so the user can try
         ' again or cancel.
         If e.Error IsNot Nothing Then MsgBox("There was a problem uploading the photo: " & e.Error.Message, , "Problem Uploading")
-        If e.Error IsNot Nothing OrElse _UploadedPhotoID Is Nothing Then Exit Sub
+        If _UploadedPhotoID Is Nothing Then Exit Sub
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
