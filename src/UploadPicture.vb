@@ -1,25 +1,25 @@
 Imports FlickrNet
 
 Public Class UploadPicture
-    Public Delegate Sub SetProgressValueDelegate(ByVal ByValValue As Integer)
+    Public Delegate Sub SetProgressValueDelegate(ByVal Value As Integer)
     Public Delegate Sub SetStatusDelegate(ByVal Message As String)
     Private WithEvents _flickr As Flickr
     Private _Settings As Settings
-    Private _UploadedPhotoID As UploadedPicture
+    Private _UploadedPicture As UploadedPicture
     Private _UploadingPicture As Boolean
 
     ''' <summary>
-    ''' The PhotoId of the the uploaded picture
+    ''' The uploaded picture, with its PhotoId, file name and service
     ''' </summary>
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Property UploadedPicture() As UploadedPicture
         Get
-            Return _UploadedPhotoID
+            Return _UploadedPicture
         End Get
         Set(ByVal value As UploadedPicture)
-            _UploadedPhotoID = value
+            _UploadedPicture = value
         End Set
     End Property
 
@@ -129,7 +129,7 @@ Public Class UploadPicture
         ' A failed upload, or one the worker gave up on, leaves the dialog open, so the user can try
         ' again or cancel.
         If e.Error IsNot Nothing Then MsgBox("There was a problem uploading the photo: " & e.Error.Message, , "Problem Uploading")
-        If _UploadedPhotoID Is Nothing Then Exit Sub
+        If _UploadedPicture Is Nothing Then Exit Sub
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
@@ -299,7 +299,7 @@ Public Class UploadPicture
         PhotoID = _flickr.UploadPicture(FileName, Title, Description, Tags, True, False, False)
         SetStatus("Uploaded as PhotoID " + PhotoID)
         ' The caller reads this through UploadedPicture after the dialog returns OK.
-        _UploadedPhotoID = New UploadedPicture(PhotoID, FileName, _Settings.CurrentPhotoService)
+        _UploadedPicture = New UploadedPicture(PhotoID, FileName, _Settings.CurrentPhotoService)
     End Sub
 
     Private Sub EnableControls(ByVal enable As Boolean)
