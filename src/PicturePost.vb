@@ -208,8 +208,7 @@ Public Class PicturePost
                 ' The file is looked for as "<PrivateBinPath>\WLWPicturePost\<simple name>.dll".
                 ' Only assemblies this plugin itself references get here.
                 Dim DLLPath As String = System.AppDomain.CurrentDomain.SetupInformation.PrivateBinPath & "\WLWPicturePost\" & args.Name.Split(","c)(0) & ".dll"
-                Dim tmpAssembly As System.Reflection.Assembly = System.Reflection.Assembly.LoadFrom(DLLPath)
-                Return tmpAssembly
+                Return System.Reflection.Assembly.LoadFrom(DLLPath)
             End If
         Next
 
@@ -485,7 +484,7 @@ Public Class PicturePost
         TargetRectangle.Width = (bmpAnswer.Width)
         TargetRectangle.Height = (bmpAnswer.Height)
 
-        Dim g As Graphics = Graphics.FromImage(CType(bmpAnswer, Image))
+        Dim g As Graphics = Graphics.FromImage(bmpAnswer)
         Try
 
             Dim brush As New TextureBrush(bmpAnswer) 'for background
@@ -495,8 +494,8 @@ Public Class PicturePost
             g.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
             g.FillRectangle(brush, TargetRectangle)
 
-            SourceRectangle.Width = (src.Width) + 0
-            SourceRectangle.Height = (src.Height) + 0
+            SourceRectangle.Width = src.Width
+            SourceRectangle.Height = src.Height
 
 
             xAspect = (CDbl(src.Width) / src.Height)

@@ -223,9 +223,8 @@ Public Class UploadPicture
         Dim proxy As Net.WebProxy = WindowsLive.Writer.Api.PluginHttpRequest.GetWriterProxy
         If proxy IsNot Nothing Then MyFlickr.Proxy = proxy
 
-        Dim MyAuth As Auth
         Try
-            MyAuth = MyFlickr.AuthCheckToken(Token)
+            MyFlickr.AuthCheckToken(Token)
         Catch ex As FlickrException
             Return False 'Token is invalid
         End Try
@@ -291,8 +290,6 @@ Public Class UploadPicture
             AuthToken = GetServiceAuthToken()
             _flickr.AuthToken = AuthToken
         End If
-
-        Dim Cancelled As Boolean = False
 
         'Upload Picture
         SetStatus("Uploading now...")
