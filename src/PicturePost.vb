@@ -94,7 +94,7 @@ Public Class PicturePost
 
         'Set the display and value member
         Me.InsertAsComboBox.DisplayMember = "Title"
-        Me.InsertAsComboBox.ValueMember = "DisplayAs"
+        Me.InsertAsComboBox.ValueMember = "InsertAs"
         Me.InsertAsComboBox.Items.Add(New InsertAsComboBoxItem("Thumbnail", InsertAsComboBoxItem.InsertAsOptionList.Thumbnail))
         Me.InsertAsComboBox.Items.Add(New InsertAsComboBoxItem("Square Thumbnail", InsertAsComboBoxItem.InsertAsOptionList.SquareThumbnail))
         Me.InsertAsComboBox.Items.Add(New InsertAsComboBoxItem("Small Image", InsertAsComboBoxItem.InsertAsOptionList.SmallURL))
@@ -312,20 +312,20 @@ Public Class PicturePost
     End Function
 
     ''' <summary>
-    ''' The result is cast to FlickrNet.SupportedService, so these numbers must stay in step with
-    ''' that enum. Unknown services get the same value as Flickr.
+    ''' The result is cast to FlickrNet.SupportedService. Unknown services get the same value as
+    ''' Flickr.
     ''' </summary>
     Private Function GetPhotoService() As Integer
 
         Select Case _Settings.CurrentPhotoService
             Case Settings.SupportedServiceList.Flickr
-                Return 0
+                Return SupportedService.Flickr
 
             Case Settings.SupportedServiceList.TwentyThreeHQ
-                Return 2
+                Return SupportedService.TwentyThreeHQ
 
             Case Else
-                Return 0
+                Return SupportedService.Flickr
 
         End Select
 
@@ -535,7 +535,7 @@ Public Class PicturePost
         Finally
             ' Only the Graphics is disposed. The returned bitmap belongs to the caller, here the
             ' ImageList.
-            If g IsNot Nothing Then DirectCast(g, IDisposable).Dispose()
+            If g IsNot Nothing Then g.Dispose()
 
         End Try
 
